@@ -46,7 +46,7 @@ Public Class config
             'Scramble worked again through avoiding reg bug
             For i As Integer = 1 To 12
                 cfg1 = cfg
-                Call setLic()
+                Call Lic.setLic()
                 Dim reg As Microsoft.Win32.RegistryKey
                 reg = LocalMachine.OpenSubKey("Software\Cytanex\eMailMyIP\")
                 Form1.randomPassword = reg.GetValue("lic").ToString
