@@ -2,7 +2,7 @@ Imports Microsoft.Win32
 Class Lic
     Friend Shared Sub checkLic()
         Dim License As String = ""
-        Dim rk As RegistryKey = Registry.LocalMachine.OpenSubKey("Software\Cytanex\eMailMyIP\")
+        Dim rk As RegistryKey = Registry.LocalMachine.CreateSubKey("Software\Cytanex\eMailMyIP\")
         License = rk.GetValue("lic", "").ToString ' read the value
         rk.Close()
         If License = "" Then
