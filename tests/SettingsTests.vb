@@ -1,0 +1,117 @@
+Imports System.IO
+Imports Microsoft.Win32
+
+Public Class SettingsTests
+    <Fact>
+    Public Sub StartMakesTheMachineKeyAndAsksForSettings()
+        Desk.Begin()
+        Try
+            Registry.LocalMachine.DeleteSubKeyTree("Software\Cytanex", False)
+            Dim shown As String = Nothing
+            Dim watch As New Timer With {.Interval = 100}
+            AddHandler watch.Tick, Sub()
+                                       Dim main As Form1 = eMailMyIP.My.MyProject.Forms.Form1
+                                       If Not main.Visible Then Return
+                                       watch.Stop()
+                                       shown = main.txtPageSource.Text
+                                       main.Timer1.Stop()
+                                       main.Close()
+                                   End Sub
+            watch.Start()
+            eMailMyIP.My.MyProject.Application.Run({})
+            Assert.Equal("Server Unreachable. Will try again at next interval", shown)
+            Assert.Matches("^[A-Z]{48}$", Registry.LocalMachine.OpenSubKey("Software\Cytanex\eMailMyIP").GetValue("lic"))
+            Assert.Equal({"Configure First"}, Desk.Said)
+        Finally
+            Desk.Finish()
+        End Try
+    End Sub
+
+    ' Opens the settings window from the main window as a person does: the link, then Yes.
+    Private Function OpenSettings(main As Form1) As config
+        Desk.Reply(DialogResult.Yes)
+        Desk.Click(main.lblConfigure)
+        Return Desk.Opened(Of config)()
+    End Function
+
+    <Fact>
+    Public Sub SettingsAreSavedScrambledAndShownAgain()
+        Desk.Begin()
+        Try
+            Dim main As Form1 = Desk.Start()
+            Dim win As config = OpenSettings(main)
+            Assert.False(main.Enabled)
+            win.cbOnlyIfch.Checked = True
+            win.txtFreq.Text = "7"
+            win.txtSmtp.Text = "mail.example.org"
+            win.ckbCredReq.Checked = True
+            win.txtUserName.Text = "bob"
+            win.txtPassword.Text = "s3cret!"
+            win.txtPort.Text = "2525"
+            win.txtFrom.Text = "me@example.org"
+            win.txtEmail.Text = "you@example.org"
+            win.txtComment.Text = "Office PC"
+            win.btnSave.PerformClick()
+            Assert.True(main.Enabled)
+            Dim saved As String = File.ReadAllText("emip.dat")
+            For Each plain As String In {"mail.example.org", "bob", "s3cret!", "2525", "example.org", "Office PC"}
+                Assert.DoesNotContain(plain, saved)
+            Next
+
+            win = OpenSettings(main)
+            Assert.True(win.cbOnlyIfch.Checked)
+            Assert.Equal({"7", "mail.example.org", "bob", "s3cret!", "2525", "me@example.org", "you@example.org", "Office PC"},
+                         {win.txtFreq.Text, win.txtSmtp.Text, win.txtUserName.Text, win.txtPassword.Text, win.txtPort.Text, win.txtFrom.Text, win.txtEmail.Text, win.txtComment.Text})
+            Assert.Contains("SMTP Server:" & vbCrLf & "mail.example.org", Desk.Said.Last())
+        Finally
+            Desk.Finish()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CancelWritesNothing()
+        Desk.Begin()
+        Try
+            Dim win As config = OpenSettings(Desk.Start())
+            win.txtSmtp.Text = "mail.example.org"
+            win.btnCancel.PerformClick()
+            Assert.Equal(0, New FileInfo("emip.dat").Length)
+        Finally
+            Desk.Finish()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub WithoutCredentialsBoxNameAndPasswordAreDroppedAndPortDefaultsTo25()
+        Desk.Begin()
+        Try
+            Dim main As Form1 = Desk.Start()
+            Dim win As config = OpenSettings(main)
+            win.txtSmtp.Text = "mail.example.org"
+            win.txtUserName.Text = "bob"
+            win.txtPassword.Text = "s3cret!"
+            win.ckbCredReq.Checked = False
+            win.txtPort.Text = ""
+            win.btnSave.PerformClick()
+            win = OpenSettings(main)
+            Assert.Equal({"", "", "25"}, {win.txtUserName.Text, win.txtPassword.Text, win.txtPort.Text})
+        Finally
+            Desk.Finish()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub LettersTypedIntoFrequencyOrPortAreRefused()
+        Desk.Begin()
+        Try
+            Dim win As config = OpenSettings(Desk.Start())
+            For Each box As TextBox In {win.txtFreq, win.txtPort}
+                box.Text = ""
+                Desk.Type(box, "1x5")
+                Assert.Equal("15", box.Text)
+            Next
+        Finally
+            Desk.Finish()
+        End Try
+    End Sub
+End Class
