@@ -61,12 +61,17 @@ Module Desk
         Next
     End Sub
 
-    Sub Pump(ms As Integer)
+    ' Lets the windows run until done says so, or ms have passed.
+    Sub WaitFor(done As Func(Of Boolean), Optional ms As Integer = 10000)
         Dim until As Date = Now.AddMilliseconds(ms)
-        Do
+        Do Until done() OrElse Now > until
             Application.DoEvents()
             Threading.Thread.Sleep(10)
-        Loop While Now < until
+        Loop
+    End Sub
+
+    Sub Pump(ms As Integer)
+        WaitFor(Function() False, ms)
     End Sub
 
     ' Shows the main window as the program does, through its default instance.
@@ -93,5 +98,29 @@ Module Desk
         For Each c As Char In text
             wndProc.Invoke(box, {Message.Create(box.Handle, &H102, New IntPtr(AscW(c)), IntPtr.Zero)})
         Next
+    End Sub
+
+    ' Opens the settings window from the main window as a person does: the link, then Yes.
+    Function OpenSettings(main As Form1) As config
+        Reply(DialogResult.Yes)
+        Click(main.lblConfigure)
+        Return Opened(Of config)()
+    End Function
+
+    ' Fills in the settings window and saves it as a person does: the given server, port, frequency and
+    ' only-if-changed box, with user name and password, from, to and comment.
+    Sub Configure(main As Form1, smtp As String, port As String, Optional freq As String = "10", Optional onlyIfChanged As Boolean = False)
+        Dim win As config = OpenSettings(main)
+        win.cbOnlyIfch.Checked = onlyIfChanged
+        win.txtFreq.Text = freq
+        win.txtSmtp.Text = smtp
+        win.ckbCredReq.Checked = True
+        win.txtUserName.Text = "bob"
+        win.txtPassword.Text = "s3cret!"
+        win.txtPort.Text = port
+        win.txtFrom.Text = "me@example.org"
+        win.txtEmail.Text = "you@example.org"
+        win.txtComment.Text = "Office PC"
+        win.btnSave.PerformClick()
     End Sub
 End Module

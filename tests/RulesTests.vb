@@ -32,6 +32,7 @@ Public Class RulesTests
     Public Sub SettingsFileIsReadBackFieldByField()
         Desk.Begin()
         Try
+            Desk.Start()
             Form1.randomPassword = Key
             Dim fields As String() = {"T", "7", "mail.example.org", "you@example.org", "Office PC", "bob", "s3cret!", "2525", "me@example.org"}
             FileOpen(1, "emip.dat", OpenMode.Output, OpenAccess.Write)

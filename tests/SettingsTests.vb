@@ -27,38 +27,19 @@ Public Class SettingsTests
         End Try
     End Sub
 
-    ' Opens the settings window from the main window as a person does: the link, then Yes.
-    Private Function OpenSettings(main As Form1) As config
-        Desk.Reply(DialogResult.Yes)
-        Desk.Click(main.lblConfigure)
-        Return Desk.Opened(Of config)()
-    End Function
-
     <Fact>
     Public Sub SettingsAreSavedScrambledAndShownAgain()
         Desk.Begin()
         Try
             Dim main As Form1 = Desk.Start()
-            Dim win As config = OpenSettings(main)
-            Assert.False(main.Enabled)
-            win.cbOnlyIfch.Checked = True
-            win.txtFreq.Text = "7"
-            win.txtSmtp.Text = "mail.example.org"
-            win.ckbCredReq.Checked = True
-            win.txtUserName.Text = "bob"
-            win.txtPassword.Text = "s3cret!"
-            win.txtPort.Text = "2525"
-            win.txtFrom.Text = "me@example.org"
-            win.txtEmail.Text = "you@example.org"
-            win.txtComment.Text = "Office PC"
-            win.btnSave.PerformClick()
+            Desk.Configure(main, "mail.example.org", "2525", "7", True)
             Assert.True(main.Enabled)
             Dim saved As String = File.ReadAllText("emip.dat")
             For Each plain As String In {"mail.example.org", "bob", "s3cret!", "2525", "example.org", "Office PC"}
                 Assert.DoesNotContain(plain, saved)
             Next
 
-            win = OpenSettings(main)
+            Dim win As config = Desk.OpenSettings(main)
             Assert.True(win.cbOnlyIfch.Checked)
             Assert.Equal({"7", "mail.example.org", "bob", "s3cret!", "2525", "me@example.org", "you@example.org", "Office PC"},
                          {win.txtFreq.Text, win.txtSmtp.Text, win.txtUserName.Text, win.txtPassword.Text, win.txtPort.Text, win.txtFrom.Text, win.txtEmail.Text, win.txtComment.Text})
@@ -72,7 +53,7 @@ Public Class SettingsTests
     Public Sub CancelWritesNothing()
         Desk.Begin()
         Try
-            Dim win As config = OpenSettings(Desk.Start())
+            Dim win As config = Desk.OpenSettings(Desk.Start())
             win.txtSmtp.Text = "mail.example.org"
             win.btnCancel.PerformClick()
             Assert.Equal(0, New FileInfo("emip.dat").Length)
@@ -86,14 +67,14 @@ Public Class SettingsTests
         Desk.Begin()
         Try
             Dim main As Form1 = Desk.Start()
-            Dim win As config = OpenSettings(main)
+            Dim win As config = Desk.OpenSettings(main)
             win.txtSmtp.Text = "mail.example.org"
             win.txtUserName.Text = "bob"
             win.txtPassword.Text = "s3cret!"
             win.ckbCredReq.Checked = False
             win.txtPort.Text = ""
             win.btnSave.PerformClick()
-            win = OpenSettings(main)
+            win = Desk.OpenSettings(main)
             Assert.Equal({"", "", "25"}, {win.txtUserName.Text, win.txtPassword.Text, win.txtPort.Text})
         Finally
             Desk.Finish()
@@ -104,7 +85,7 @@ Public Class SettingsTests
     Public Sub LettersTypedIntoFrequencyOrPortAreRefused()
         Desk.Begin()
         Try
-            Dim win As config = OpenSettings(Desk.Start())
+            Dim win As config = Desk.OpenSettings(Desk.Start())
             For Each box As TextBox In {win.txtFreq, win.txtPort}
                 box.Text = ""
                 Desk.Type(box, "1x5")
