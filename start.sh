@@ -12,6 +12,7 @@ page=$!
 /usr/bin/python3 -m aiosmtpd -n -l 127.0.0.1:2525 &
 smtp=$!
 trap 'kill $page $smtp' EXIT
+export PATH=$PWD/stubs/browser:$PATH
 mkdir -p run
 cd run
 http_proxy=http://127.0.0.1:$port MONO_REGISTRY_PATH=$PWD/registry mono ../src/bin/Debug/net48/eMailMyIP.exe
