@@ -222,18 +222,18 @@ L1:
         Call reloadInfo()
         txtPageSource.Text = "Server Unreachable. Will try again at next interval"
     End Sub
-    Protected Sub SendEmail()
+    Protected Function SendEmail() As Boolean
         GetIp()
         loadConfigFile()
         Dim subject As String = String.Empty
         Try
-            If txtPageSource.Text = "" Then
+            If txtPageSource.Text = "" Or txtPageSource.Text <> filteredPage Then
                 MsgBox("Get IP First", MsgBoxStyle.Exclamation)
-                Exit Sub
+                Return False
             Else
                 If SMTP = "" Then
                     MsgBox("Configure Settings First", MsgBoxStyle.Critical)
-                    Exit Sub
+                    Return False
                 End If
             End If
 
@@ -257,11 +257,13 @@ L1:
             _smtpServer.Send(_message)
             _message.Dispose()
             myPassword = ""
+            Return True
         Catch
             reloadInfo()
             MsgBox("SMTP Server rejected email, email address does not exist, port is wrong, or" + vbCrLf + "SMTPauthentication failed")
+            Return False
         End Try
-    End Sub
+    End Function
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         SendEmail()
     End Sub
@@ -296,8 +298,7 @@ L1:
             Call GetIp()
             If OnlyIfChanged = True Then
                 If filteredPage <> oldIP Then
-                    SendEmail()
-                    oldIP = filteredPage
+                    If SendEmail() Then oldIP = filteredPage
                     timeCounter = 1
                 Else
                     timeCounter = 1

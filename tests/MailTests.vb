@@ -50,21 +50,29 @@ Public Class MailTests
         Assert.Equal("you@example.org", mail.ToAddresses.Single().Address)
         Assert.Contains("Comment:  Office PC<br />", mail.MessageParts(0).BodyData)
         Assert.Contains("Host: www.cytanex.com<br />User-Agent:", mail.MessageParts(0).BodyData)
+        page.Stop()
+        main.Button1.PerformClick()
+        Assert.Equal("Get IP First", Desk.Said.Last())
+        Assert.Equal(1, smtp.ReceivedEmailCount)
     End Sub
 
     <Fact>
     Public Sub SendNowWithoutServerOrWithAWrongPortSendsNothing()
         main.Button1.PerformClick()
         Assert.Equal("Configure Settings First", Desk.Said.Last())
-        Dim closed As New TcpListener(IPAddress.Loopback, 0)
-        closed.Start()
-        Dim port As Integer = CType(closed.LocalEndpoint, IPEndPoint).Port
-        closed.Stop()
-        Desk.Configure(main, "localhost", port)
+        Desk.Configure(main, "localhost", ClosedPort())
         main.Button1.PerformClick()
         Assert.StartsWith("SMTP Server rejected email, ", Desk.Said.Last())
         Assert.Equal(0, smtp.ReceivedEmailCount)
     End Sub
+
+    ' A local port that nothing listens on.
+    Private Shared Function ClosedPort() As Integer
+        Dim closed As New TcpListener(IPAddress.Loopback, 0)
+        closed.Start()
+        ClosedPort = CType(closed.LocalEndpoint, IPEndPoint).Port
+        closed.Stop()
+    End Function
 
     <Fact>
     Public Sub APageWithoutTheEndOfTheIpLineLeavesTheBoxEmpty()
@@ -94,6 +102,9 @@ Public Class MailTests
 
     <Fact>
     Public Sub ScheduledSendOnlyIfChangedMailsOnlyANewAddress()
+        Desk.Configure(main, "localhost", ClosedPort(), "1", True)
+        Round()
+        Assert.StartsWith("SMTP Server rejected email, ", Desk.Said.Last())
         Desk.Configure(main, "localhost", smtp.Configuration.Port, "1", True)
         Round()
         Assert.Equal(1, smtp.ReceivedEmailCount)
