@@ -180,6 +180,7 @@ cycleDone:
         str1 = reader.ReadToEnd
         reader.Close()
         mystream.Close()
+        newRequest.Close()
         filteredPage = str1
         unFilteredPage = str1
         temp1 = ""
@@ -219,6 +220,7 @@ here:
         Next
         Exit Sub
 L1:
+        If newRequest IsNot Nothing Then newRequest.Close()
         Call reloadInfo()
         txtPageSource.Text = "Server Unreachable. Will try again at next interval"
     End Sub
@@ -256,6 +258,7 @@ L1:
             _smtpServer.Port = myPort
             _smtpServer.Send(_message)
             _message.Dispose()
+            _smtpServer.Dispose()
             myPassword = ""
             Return True
         Catch
