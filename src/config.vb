@@ -27,6 +27,10 @@ Public Class config
             txtPort.Text = 25
         End If
 
+        If txtFreq.Text = "" Then
+            txtFreq.Text = 10
+        End If
+
         cfg1 &= vbCrLf
         cfg1 &= txtFreq.Text & vbCrLf
         cfg1 &= txtSmtp.Text & vbCrLf

@@ -63,7 +63,7 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
-    Public Sub WithoutCredentialsBoxNameAndPasswordAreDroppedAndPortDefaultsTo25()
+    Public Sub WithoutCredentialsBoxNameAndPasswordAreDroppedAndEmptyPortAndFrequencyTakeTheirDefaults()
         Desk.Begin()
         Try
             Dim main As Form1 = Desk.Start()
@@ -73,9 +73,10 @@ Public Class SettingsTests
             win.txtPassword.Text = "s3cret!"
             win.ckbCredReq.Checked = False
             win.txtPort.Text = ""
+            win.txtFreq.Text = ""
             win.btnSave.PerformClick()
             win = Desk.OpenSettings(main)
-            Assert.Equal({"", "", "25"}, {win.txtUserName.Text, win.txtPassword.Text, win.txtPort.Text})
+            Assert.Equal({"", "", "25", "10"}, {win.txtUserName.Text, win.txtPassword.Text, win.txtPort.Text, win.txtFreq.Text})
         Finally
             Desk.Finish()
         End Try
