@@ -8,16 +8,12 @@ Public Class SettingsTests
         Try
             Registry.LocalMachine.DeleteSubKeyTree("Software\Cytanex", False)
             Dim shown As String = Nothing
-            Dim watch As New Timer With {.Interval = 100}
-            AddHandler watch.Tick, Sub()
-                                       Dim main As Form1 = eMailMyIP.My.MyProject.Forms.Form1
-                                       If Not main.Visible Then Return
-                                       watch.Stop()
+            Dim main As Form1 = eMailMyIP.My.MyProject.Forms.Form1
+            AddHandler main.Shown, Sub()
                                        shown = main.txtPageSource.Text
                                        main.Timer1.Stop()
-                                       main.Close()
+                                       main.BeginInvoke(New MethodInvoker(AddressOf main.Close))
                                    End Sub
-            watch.Start()
             eMailMyIP.My.MyProject.Application.Run({})
             Assert.Equal("Server Unreachable. Will try again at next interval", shown)
             Assert.Matches("^[A-Z]{48}$", Registry.LocalMachine.OpenSubKey("Software\Cytanex\eMailMyIP").GetValue("lic"))
