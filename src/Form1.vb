@@ -73,7 +73,7 @@ Public Class Form1
 
     End Function
     Protected Shared Sub loadConfigFile()
-        Dim text As Char
+        Dim character As Char
         OnlyIfChanged = False
         freq = 10
         SMTP = ""
@@ -108,8 +108,8 @@ Public Class Form1
             End If
             Dim myTemp As String = ""
             For i = 4 To Len(configInfo)
-                text = Mid(configInfo, i, 1)
-                If (text = vbCr) Then
+                character = Mid(configInfo, i, 1)
+                If (character = vbCr) Then
                     If counter = 0 Then
                         freq = myTemp
                         myTemp = ""
@@ -145,8 +145,8 @@ Public Class Form1
                         GoTo cycleDone
                     End If
                 End If
-                If text <> vbCr And text <> vbLf Then
-                    myTemp = myTemp + text
+                If character <> vbCr And character <> vbLf Then
+                    myTemp = myTemp + character
                 End If
             Next
         End If
@@ -167,22 +167,22 @@ cycleDone:
     Protected Sub GetIp()
         On Error GoTo L1
         txtPageSource.Text = ""
-        Dim someText As String = "http://www.cytanex.com/IPBETA300.php"
-        Dim str1 As String
+        Dim ipPageUrl As String = "http://www.cytanex.com/IPBETA300.php"
+        Dim page As String
         Dim a As Integer
         Dim q As Integer
         Dim t As Char
         Dim temp1 As String
-        Dim w As HttpWebRequest = HttpWebRequest.Create(someText)
-        Dim newRequest As WebResponse = w.GetResponse()
-        Dim mystream As Stream = newRequest.GetResponseStream()
+        Dim request As HttpWebRequest = HttpWebRequest.Create(ipPageUrl)
+        Dim response As WebResponse = request.GetResponse()
+        Dim mystream As Stream = response.GetResponseStream()
         Dim reader As StreamReader = New StreamReader(mystream, Encoding.ASCII)
-        str1 = reader.ReadToEnd
+        page = reader.ReadToEnd
         reader.Close()
         mystream.Close()
-        newRequest.Close()
-        filteredPage = str1
-        unFilteredPage = str1
+        response.Close()
+        filteredPage = page
+        unFilteredPage = page
         temp1 = ""
         'this extracts the ip address from heavy stuff
         For a = 1 To Len(filteredPage)
@@ -220,7 +220,7 @@ here:
         Next
         Exit Sub
 L1:
-        If newRequest IsNot Nothing Then newRequest.Close()
+        If response IsNot Nothing Then response.Close()
         Call reloadInfo()
         txtPageSource.Text = "Server Unreachable. Will try again at next interval"
     End Sub
@@ -241,17 +241,16 @@ L1:
 
             Dim _smtpServer As New System.Net.Mail.SmtpClient(SMTP)
             Dim _to As New System.Net.Mail.MailAddress(eMailAddress, eMailAddress)
-            Dim _from As New System.Net.Mail.MailAddress(eMailAddress)
-            Dim _from2 As New System.Net.Mail.MailAddress(emailFrom)
+            Dim _from As New System.Net.Mail.MailAddress(emailFrom)
             Dim _message As New System.Net.Mail.MailMessage
             Dim basicAuthenticationInfo As New _
                 System.Net.NetworkCredential(myUserName, scramble(myPassword, randomPassword))
             _message.To.Add(_to)
-            _message.From = _from2
+            _message.From = _from
             _message.IsBodyHtml = True
             subject = filteredPage.Split(";")(0)
             _message.Subject = subject
-            _message.Body = subject & "<br />Comment:  " & comment.ToString & "<br />" & Now & _
+            _message.Body = subject & "<br />Comment:  " & comment & "<br />" & Now & _
             "<br /><br /><br />Powered by <a href='http://www.cytanex.com'>www.cytanex.com </a><br /><br />" & unFilteredPage
             _smtpServer.UseDefaultCredentials = False
             _smtpServer.Credentials = basicAuthenticationInfo
@@ -274,8 +273,8 @@ L1:
         Call config()
     End Sub
     Protected Shared Sub config()
-        If MsgBox("SendOnlyIfIPChanges:" & vbCrLf & OnlyIfChanged.ToString & vbCrLf + vbCrLf + "How Often to Send(Min.):" & vbCrLf & freq.ToString & vbCrLf + vbCrLf + "SMTP Server:" & vbCrLf & SMTP.ToString & vbCrLf + vbCrLf + "UserName:" & vbCrLf & _
-        myUserName.ToString & vbCrLf + vbCrLf + "Password:" & vbCrLf & "<*>" + vbCrLf + vbCrLf + "Port:" & vbCrLf & myPort.ToString & vbCrLf + vbCrLf + "From: Email Address:" & vbCrLf + emailFrom + vbCrLf + vbCrLf + "To: Email Address:" & vbCrLf & eMailAddress.ToString & vbCrLf + vbCrLf + "Comment:" & vbCrLf & comment.ToString & vbCrLf + vbCrLf + vbCrLf + "Modify this information?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
+        If MsgBox("SendOnlyIfIPChanges:" & vbCrLf & OnlyIfChanged.ToString & vbCrLf + vbCrLf + "How Often to Send(Min.):" & vbCrLf & freq.ToString & vbCrLf + vbCrLf + "SMTP Server:" & vbCrLf & SMTP & vbCrLf + vbCrLf + "UserName:" & vbCrLf & _
+        myUserName & vbCrLf + vbCrLf + "Password:" & vbCrLf & "<*>" + vbCrLf + vbCrLf + "Port:" & vbCrLf & myPort & vbCrLf + vbCrLf + "From: Email Address:" & vbCrLf + emailFrom + vbCrLf + vbCrLf + "To: Email Address:" & vbCrLf & eMailAddress & vbCrLf + vbCrLf + "Comment:" & vbCrLf & comment & vbCrLf + vbCrLf + vbCrLf + "Modify this information?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             loadConfigFile()
             Dim myConfig As New config()
             myConfig.Show()
