@@ -14,13 +14,13 @@ Public Class config
 
         FileOpen(1, txtHomeDir.Text & "emip.dat", OpenMode.Output, OpenAccess.Write)
 
-        Dim cfg As String
-        Dim cfg1 As String
+        Dim plainConfigInfo As String
+        Dim configInfo As String
 
         If cbOnlyIfch.Checked Then
-            cfg1 = "T"
+            configInfo = "T"
         Else
-            cfg1 = "F"
+            configInfo = "F"
         End If
 
         If txtPort.Text = "" Then
@@ -31,38 +31,38 @@ Public Class config
             txtFreq.Text = 10
         End If
 
-        cfg1 &= vbCrLf
-        cfg1 &= txtFreq.Text & vbCrLf
-        cfg1 &= txtSmtp.Text & vbCrLf
-        cfg1 &= txtEmail.Text & vbCrLf
-        cfg1 &= txtComment.Text & vbCrLf
-        cfg1 &= txtUserName.Text & vbCrLf
-        cfg1 &= txtPassword.Text & vbCrLf
-        cfg1 &= txtPort.Text & vbCrLf
-        cfg1 &= txtFrom.Text & vbCrLf
+        configInfo &= vbCrLf
+        configInfo &= txtFreq.Text & vbCrLf
+        configInfo &= txtSmtp.Text & vbCrLf
+        configInfo &= txtEmail.Text & vbCrLf
+        configInfo &= txtComment.Text & vbCrLf
+        configInfo &= txtUserName.Text & vbCrLf
+        configInfo &= txtPassword.Text & vbCrLf
+        configInfo &= txtPort.Text & vbCrLf
+        configInfo &= txtFrom.Text & vbCrLf
 
-        cfg = cfg1
-        cfg1 = scramble(cfg1, Form1.randomPassword)
+        plainConfigInfo = configInfo
+        configInfo = scramble(configInfo, Form1.randomPassword)
 
-        If scramble(cfg1, Form1.randomPassword) = cfg Then
+        If scramble(configInfo, Form1.randomPassword) = plainConfigInfo Then
             'Scramble -> unscramble worked, so save
         Else
             'Scramble worked again through avoiding reg bug
             For i As Integer = 1 To 12
-                cfg1 = cfg
+                configInfo = plainConfigInfo
                 Call Lic.setLic()
                 Dim reg As Microsoft.Win32.RegistryKey
                 reg = LocalMachine.OpenSubKey("Software\Cytanex\eMailMyIP\")
                 Form1.randomPassword = reg.GetValue("lic").ToString
                 reg.Close()
-                cfg1 = scramble(cfg1, Form1.randomPassword)
-                If scramble(cfg1, Form1.randomPassword) = cfg Then
+                configInfo = scramble(configInfo, Form1.randomPassword)
+                If scramble(configInfo, Form1.randomPassword) = plainConfigInfo Then
                     Exit For
                 End If
             Next
         End If
 
-        Print(1, cfg1)
+        Print(1, configInfo)
         FileClose(1)
 
         txtPassword.Text = ""
@@ -76,7 +76,7 @@ Public Class config
     Protected Function scramble(ByVal body As String, ByVal key As String) As String
 
         Dim encryptedNum As Integer
-        Dim x2 As String = ""
+        Dim scrambledText As String = ""
         Dim bodychar, tempkeychar As Char
         Dim lenBody, lenKey, j, cnt As Integer
         tempkeychar = ""
@@ -91,13 +91,13 @@ Public Class config
 
             encryptedNum = Asc(bodychar) Xor Asc(tempkeychar) + 75
             bodychar = Chr(encryptedNum)
-            x2 &= bodychar
+            scrambledText &= bodychar
             cnt += 1
             If cnt > lenKey Then cnt = 1
         Next
 
 
-        Return x2
+        Return scrambledText
 
     End Function
 
